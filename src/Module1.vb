@@ -219,7 +219,7 @@ Friend Module Module1
                 'エスケープシーケンス判定
                 If i <= UBound(bytCode) - 2 Then
                     'JISエスケープシーケンス ASCII
-                    If bytCode(i + 1) = &H28 And bytCode(i + 1) <= &H42 Then
+                    If bytCode(i + 1) = &H28 And bytCode(i + 2) = &H42 Then
                         mode = JISMODE.asci
                         dblCode += 6
                         i += 2  'エスケープシーケンスは3byteなので2byte進める
@@ -228,7 +228,7 @@ Friend Module Module1
                         If fixFlag Then Return JUDGEFIX
                     End If
                     'JISエスケープシーケンス 半角ﾛｰﾏ字
-                    If bytCode(i + 1) = &H28 And bytCode(i + 1) <= &H4A Then
+                    If bytCode(i + 1) = &H28 And bytCode(i + 2) = &H4A Then
                         mode = JISMODE.roma
                         dblCode += 6
                         i += 2  'エスケープシーケンスは3byteなので2byte進める
@@ -236,7 +236,7 @@ Friend Module Module1
                         If fixFlag Then Return JUDGEFIX
                     End If
                     'JISエスケープシーケンス 半角カナ
-                    If bytCode(i + 1) = &H28 And bytCode(i + 1) <= &H49 Then
+                    If bytCode(i + 1) = &H28 And bytCode(i + 2) = &H49 Then
                         mode = JISMODE.kana
                         dblCode += 6
                         i += 2  'エスケープシーケンスは3byteなので2byte進める
@@ -244,7 +244,7 @@ Friend Module Module1
                         If fixFlag Then Return JUDGEFIX
                     End If
                     'JISエスケープシーケンス 漢字コード(JIS78)
-                    If bytCode(i + 1) = &H24 And bytCode(i + 1) <= &H40 Then
+                    If bytCode(i + 1) = &H24 And bytCode(i + 2) = &H40 Then
                         mode = JISMODE.kanO
                         dblCode += 6
                         i += 2  'エスケープシーケンスは3byteなので2byte進める
@@ -252,7 +252,7 @@ Friend Module Module1
                         If fixFlag Then Return JUDGEFIX
                     End If
                     'JISエスケープシーケンス 漢字コード(JIS83)
-                    If bytCode(i + 1) = &H24 And bytCode(i + 1) <= &H42 Then
+                    If bytCode(i + 1) = &H24 And bytCode(i + 2) = &H42 Then
                         mode = JISMODE.kanN
                         dblCode += 6
                         i += 2  'エスケープシーケンスは3byteなので2byte進める
@@ -260,7 +260,7 @@ Friend Module Module1
                         If fixFlag Then Return JUDGEFIX
                     End If
                     'JISエスケープシーケンス 漢字コード(JIS90)
-                    If bytCode(i + 1) = &H24 And bytCode(i + 1) <= &H44 Then
+                    If bytCode(i + 1) = &H24 And bytCode(i + 2) = &H44 Then
                         mode = JISMODE.kanH
                         dblCode += 6
                         i += 2  'エスケープシーケンスは3byteなので2byte進める

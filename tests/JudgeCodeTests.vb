@@ -13,9 +13,11 @@ Public Class JudgeCodeTests
         Assert.Equal(expected, JudgeCode(Encoding.GetEncoding(encodingName).GetBytes(Text)))
     End Sub
 
-    ' Each marker decides before any scoring, ahead of text that would otherwise score as SJIS.
+    ' Each marker decides before any scoring, ahead of text that would otherwise score as SJIS;
+    ' an ESC ( whose third byte ends no JIS escape is no marker.
     <Theory>
     <InlineData(New Byte() {&H1B, &H28, &H42}, "JIS")>
+    <InlineData(New Byte() {&H1B, &H28, &H5A, &H0A}, "SJIS")>
     <InlineData(New Byte() {&HFF, &HFE}, "UNICODE")>
     <InlineData(New Byte() {&HEF, &HBB, &HBF}, "UTF8")>
     Public Sub MarkerDecidesFirst(marker As Byte(), expected As String)
