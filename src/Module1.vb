@@ -7,11 +7,11 @@ Friend Module Module1
     ''' </summary>
     Const JUDGESIZEMAX = 100000
     ''' <summary>
-    ''' SingleByteWeight and Multi_ByteWeight are the multipliers JudgeUTF7 applies to soutoCount
+    ''' SingleByteWeight and MultiByteWeight are the multipliers JudgeUTF7 applies to soutoCount
     ''' when a '-' ends a run.
     ''' </summary>
     Const SingleByteWeight = 1
-    Const Multi_ByteWeight = 2
+    Const MultiByteWeight = 2
     ''' <summary>
     ''' Shift state set by the last JIS escape; ctrl is the state before any escape.
     ''' </summary>
@@ -472,7 +472,7 @@ Friend Module Module1
                     'UTF7対象文字の直後にハイフンが表れた
                     soutoCount += 1
                     ' "+-" scores 4 for its 2 bytes.
-                    dblCode = dblCode + (soutoCount * Multi_ByteWeight)
+                    dblCode = dblCode + (soutoCount * MultiByteWeight)
 
                 ElseIf soutoCount >= 4 And sa < 6 And (InStr(code, Chr(bytCode(i - 1))) - 1 And mask) = 0 Then
                     'UTF7対象文字処理中にハイフンが表れた
@@ -481,7 +481,7 @@ Friend Module Module1
                     ' the leftover bits of its last character all zero. It then scores (run + 2) *
                     ' 2, which is 2 per byte: "+AAA-" leaves 18 mod 8 = 2 bits, 'A' has value 0,
                     ' so it scores 5 * 2 = 10.
-                    dblCode = dblCode + (soutoCount * Multi_ByteWeight)
+                    dblCode = dblCode + (soutoCount * MultiByteWeight)
                 End If
                 ' Any '-' ends the run whether or not it scored; a shorter run scores nothing.
                 soutoCount = 0
