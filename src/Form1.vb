@@ -36,7 +36,6 @@ Public Class Form1
         If ofd.ShowDialog() = DialogResult.OK Then
             Dim s As IO.Stream = ofd.OpenFile()
             Dim br As New IO.BinaryReader(s)
-            ReDim cod(s.Length - 1)
             cod = br.ReadBytes(CInt(s.Length))
 
             br.Close()

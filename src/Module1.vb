@@ -493,7 +493,7 @@ Friend Module Module1
                         ' and mask selects them. For example, 3 characters give 18 bits, so sa = 2
                         ' and mask = 3; the check happens when '-' arrives.
                         shou = CLng(Int(soutoCount * 6 / 8))
-                        sa = CLng(soutoCount * 6 - shou * 8)
+                        sa = soutoCount * 6 - shou * 8
                         mask = CLng(2 ^ sa - 1)
                         soutoCount += 1
                     Else
